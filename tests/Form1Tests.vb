@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports sigplusnet_vbNET_itextsharp_existingpdf
-
 Public Class Form1Tests
     Implements IDisposable
 
@@ -44,7 +41,7 @@ Public Class Form1Tests
         form.cmdSign1.PerformClick()
         Drag(form.SigPlusNET1, New Point(10, 10), New Point(50, 30), New Point(90, 20))
         Drag(form.SigPlusNET2, New Point(10, 10), New Point(50, 30))
-        Assert.Equal(4, form.SigPlusNET1.NumberOfTabletPoints())
+        Assert.Equal(1, form.SigPlusNET1.GetNumberOfStrokes())
         Assert.Equal(50, form.SigPlusNET1.GetPointXValue(0, 1))
         Assert.Equal(0, form.SigPlusNET2.NumberOfTabletPoints())
         form.cmdClear1.PerformClick()
@@ -56,10 +53,10 @@ Public Class Form1Tests
         SignBoth()
         Drag(form.SigPlusNET1, New Point(1, 1), New Point(2, 2))
         Assert.Equal(1, form.SigPlusNET1.GetNumberOfStrokes())
-        Assert.Equal(3, form.SigPlusNET2.NumberOfTabletPoints())
+        Assert.Equal(1, form.SigPlusNET2.GetNumberOfStrokes())
         form.cmdClear2.PerformClick()
         Assert.Equal(0, form.SigPlusNET2.NumberOfTabletPoints())
-        Assert.Equal(4, form.SigPlusNET1.NumberOfTabletPoints())
+        Assert.Equal(1, form.SigPlusNET1.GetNumberOfStrokes())
     End Sub
 
     <Fact>

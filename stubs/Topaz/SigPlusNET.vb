@@ -1,7 +1,4 @@
 ' Stand-in for the signature pad's .NET control (a device): the mouse stands in for the pen.
-Imports System.Drawing
-Imports System.Drawing.Drawing2D
-Imports System.Windows.Forms
 
 Namespace Topaz
 

@@ -1,8 +1,4 @@
 ' Replacement for the iTextSharp members that Form1 calls; PDFsharp does the PDF work.
-Imports System.Drawing
-Imports System.Drawing.Imaging
-Imports System.IO
-Imports PdfSharp.Drawing
 
 Namespace iTextSharp.text
 

@@ -62,7 +62,7 @@ Public Class Form1
         Dim j As Integer
         Dim X As Integer
         Dim Y As Integer
-        Dim aphs As Integer
+        Dim aphs As Double
         Dim sheight As Integer
 
         Dim thisImage As Image
@@ -100,9 +100,9 @@ Public Class Form1
                 Next j
             Next i
 
-            ' Width over height, rounded to a whole number. A 300 by 100 extent gives 3, and 250
-            ' by 100 gives 2 because halves round to even. A signature with no height makes the
-            ' conversion to Integer throw, which the Catch below swallows.
+            ' Width over height: a 300 by 100 extent gives 3, and 250 by 100 gives 2.5. A signature
+            ' with no height makes the image width's conversion to Integer throw, which the Catch
+            ' below reports.
             aphs = (xmax - xmin) / (ymax - ymin)
 
             sheight = 200
@@ -125,6 +125,7 @@ Public Class Form1
             ' Use the GetSigImage() method to get the signature image
             sigImage1 = SigPlusNET1.GetSigImage()
             thisImage = Image.GetInstance(sigImage1, Drawing.Imaging.ImageFormat.Gif)
+            sigImage1.Dispose()
             ' Pixels with value 255 become transparent so the form shows through around the
             ' strokes.
             thisImage.Transparency = New Integer() {255, 255}
@@ -155,7 +156,7 @@ Public Class Form1
                 Next j
             Next i
 
-            ' Same rounding and zero-height behaviour as for the first pad.
+            ' Same ratio and zero-height behaviour as for the first pad.
             aphs = (xmax - xmin) / (ymax - ymin)
 
             sheight = 200
@@ -171,20 +172,22 @@ Public Class Form1
             ' Use the GetSigImage() method to get the signature image
             sigImage2 = SigPlusNET2.GetSigImage()
             otherImage = Image.GetInstance(sigImage2, Drawing.Imaging.ImageFormat.Gif)
+            sigImage2.Dispose()
             otherImage.Transparency = New Integer() {255, 255}
             otherImage.SetAbsolutePosition(50, 200)
             otherImage.ScalePercent(30.0F)
             cb.AddImage(otherImage)
 
+        Catch ex As Exception
+            ' possible exceptions thrown by the itextsharp library are huge and descriptive at:
+            ' http://api.itextpdf.com/itext/index.html?com/itextpdf/text/DocumentException.html
+            MessageBox.Show(ex.Message)
+        Finally
             '-----------------------------------------------
             ' Close the PDF 
             stamper.Close()
             ' Close the PDF to release the lock
             reader.Close()
-
-        Catch ex As Exception
-            ' possible exceptions thrown by the itextsharp library are huge and descriptive at:
-            ' http://api.itextpdf.com/itext/index.html?com/itextpdf/text/DocumentException.html
         End Try
 
     End Sub

@@ -78,6 +78,25 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
+    Public Sub PlaceSignaturesReportsAFlatSignatureAndClosesTheFiles()
+        form.cmdSign1.PerformClick()
+        Drag(form.SigPlusNET1, New Point(10, 10), New Point(100, 10))
+        form.cmdSign2.PerformClick()
+        Drag(form.SigPlusNET2, New Point(20, 20), New Point(170, 70))
+        Dim shown As Form = Nothing
+        Using dismiss As New Timer With {.Interval = 200}
+            AddHandler dismiss.Tick, Sub()
+                                         shown = Application.OpenForms.Cast(Of Form)().Last()
+                                         shown.Close()
+                                     End Sub
+            dismiss.Start()
+            form.cmdPlaceSigs.PerformClick()
+        End Using
+        Assert.NotNull(shown)
+        PdfSharp.Pdf.IO.PdfReader.Open(output, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Modify).Dispose()
+    End Sub
+
+    <Fact>
     Public Sub PlaceSignaturesWritesNothingWhenAPadIsEmpty()
         form.cmdSign1.PerformClick()
         Drag(form.SigPlusNET1, New Point(10, 10), New Point(100, 60))

@@ -57,6 +57,7 @@ Namespace iTextSharp.text
             Next
             Dim png As New MemoryStream()
             masked.Save(png, ImageFormat.Png)
+            masked.Dispose()
             png.Position = 0
             Return XImage.FromStream(png)
         End Function

@@ -62,7 +62,7 @@ Public Class Form1
         Dim j As Integer
         Dim X As Integer
         Dim Y As Integer
-        Dim aphs As Double
+        Dim aspectRatio As Double
         Dim sheight As Integer
 
         Dim thisImage As Image
@@ -103,7 +103,7 @@ Public Class Form1
             ' Width over height: a 300 by 100 extent gives 3, and 250 by 100 gives 2.5. A signature
             ' with no height makes the image width's conversion to Integer throw, which the Catch
             ' below reports.
-            aphs = (xmax - xmin) / (ymax - ymin)
+            aspectRatio = (xmax - xmin) / (ymax - ymin)
 
             sheight = 200
 
@@ -116,7 +116,7 @@ Public Class Form1
             SigPlusNET1.SetJustifyMode(5)
             ' With sheight 200 and a ratio of 3, the image is 900 by 300 pixels with a 20-pixel
             ' pen.
-            SigPlusNET1.SetImageXSize(Int(aphs * sheight * 1.5))
+            SigPlusNET1.SetImageXSize(Int(aspectRatio * sheight * 1.5))
             SigPlusNET1.SetImageYSize(Int(sheight * 1.5))
 
             SigPlusNET1.SetAntiAliasLineScale(0.4)
@@ -157,13 +157,13 @@ Public Class Form1
             Next i
 
             ' Same ratio and zero-height behaviour as for the first pad.
-            aphs = (xmax - xmin) / (ymax - ymin)
+            aspectRatio = (xmax - xmin) / (ymax - ymin)
 
             sheight = 200
 
             SigPlusNET2.SetImagePenWidth(Int(sheight * 0.1))
             SigPlusNET2.SetJustifyMode(5)
-            SigPlusNET2.SetImageXSize(Int(aphs * sheight * 1.5))
+            SigPlusNET2.SetImageXSize(Int(aspectRatio * sheight * 1.5))
             SigPlusNET2.SetImageYSize(Int(sheight * 1.5))
 
             SigPlusNET2.SetAntiAliasLineScale(0.4)
